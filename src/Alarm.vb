@@ -1,0 +1,3 @@
+Public Class Alarm
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,2 @@
+Public Class CommComm
+End Class

@@ -1,0 +1,3 @@
+Public Class GainSearch
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,22 @@
+'------------------------------------------------------------------------------
+' The start of the program: My.Application opens the main MDI window MDItbl.
+'------------------------------------------------------------------------------
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThrough()> _
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = False
+            Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThrough()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.Si3Wave.My.MyProject.Forms.MDItbl
+        End Sub
+    End Class
+End Namespace

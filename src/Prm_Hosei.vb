@@ -1,0 +1,3 @@
+Public Class Prm_Hosei
+    Inherits System.Windows.Forms.Form
+End Class

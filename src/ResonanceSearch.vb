@@ -1,0 +1,3 @@
+Public Class ResonanceSearch
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,2 @@
+Public Class TblWrit
+End Class

@@ -1,0 +1,3 @@
+Public Class TorqueResearch
+    Inherits System.Windows.Forms.Form
+End Class

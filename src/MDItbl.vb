@@ -1,4 +1,6 @@
 Public Class MDItbl
+    ' Set while the program starts afresh: the settings of this run are not kept.
+    Private Restarting As Boolean = False
 
     ''' <summary>
     ''' The child windows, in the order the window menu lists them.
@@ -16,6 +18,7 @@ Public Class MDItbl
 
         For Each child As Form In ChildForms()
             child.MdiParent = Me
+            AddHandler child.FormClosing, AddressOf Child_FormClosing
             Dim item As New ToolStripMenuItem(If(child.Text = "", child.GetType().Name, child.Text))
             item.Tag = child
             AddHandler item.Click, AddressOf MenuWindow_Click
@@ -41,7 +44,7 @@ Public Class MDItbl
     End Sub
 
     Private Sub MDItbl_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Call SaveSettings_All()
+        If Not Restarting Then Call SaveSettings_All()
         ' Child windows that hide instead of closing must not keep the program open.
         e.Cancel = False
     End Sub
@@ -50,8 +53,17 @@ Public Class MDItbl
     ''' Starts the program afresh in a new process and ends this one.
     ''' </summary>
     Friend Sub RestartApplication()
+        Restarting = True
         Application.Restart()
         End
+    End Sub
+
+    Private Sub Child_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        ' The child windows live as long as the program: closing one hides it.
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            CType(sender, Form).Hide()
+        End If
     End Sub
 
     Private Sub MenuWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -15,17 +15,18 @@ Public Class Prm_Motor
 
     ''' <summary>
     ''' Opens a motor parameter file on FileNumber and reads its NUM_MTBLS tables of SIZE_PRM_MTBL
-    ''' registers, in register order, into ViewMotorPrm. The caller closes the file.
+    ''' registers (16-bit words, read as Short since FileGet takes no unsigned type), in register
+    ''' order, into ViewMotorPrm. The caller closes the file.
     ''' </summary>
     Friend Sub LoadMotorPrmFile(ByVal FullPath As String, ByVal FileNumber As Integer)
-        Dim BufPrm(NUM_MTBLS * SIZE_PRM_MTBL - 1) As UInt16
+        Dim BufPrm(NUM_MTBLS * SIZE_PRM_MTBL - 1) As Short
         Dim MyCmpPrm As Array = BufPrm
         FileOpen(FileNumber, FullPath, OpenMode.Binary, OpenAccess.Read)
         FileGet(FileNumber, MyCmpPrm, 1)
         BufPrm = MyCmpPrm
         For t As Integer = 0 To NUM_MTBLS - 1
             For i As Integer = 0 To SIZE_PRM_MTBL - 1
-                ViewMotorPrm(t, i) = BufPrm(t * SIZE_PRM_MTBL + i)
+                ViewMotorPrm(t, i) = BufPrm(t * SIZE_PRM_MTBL + i) And &HFFFF
                 GridViewMotor.Rows(i).Cells(t).Value = Hex(ViewMotorPrm(t, i))
             Next
         Next

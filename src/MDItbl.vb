@@ -18,6 +18,8 @@ Public Class MDItbl
 
         For Each child As Form In ChildForms()
             child.MdiParent = Me
+            ' The places the settings give are kept when the window is first shown.
+            child.StartPosition = FormStartPosition.Manual
             AddHandler child.FormClosing, AddressOf Child_FormClosing
             Dim item As New ToolStripMenuItem(If(child.Text = "", child.GetType().Name, child.Text))
             item.Tag = child
@@ -96,6 +98,9 @@ Public Class MDItbl
 
     Private Sub MenuSetting_ResetSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSetting_ResetSetting.Click
         Call ResetSetting()
+        ' The running program leaves super user too, so that SaveSetting_App keeps it off.
+        MenuSystem_Password.Checked = False
+        FlgSuperUser = False
         ' The windows follow the defaults, so that closing the program keeps them.
         Call ResetWindowLayout()
     End Sub

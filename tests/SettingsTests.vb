@@ -57,6 +57,36 @@ Public Class SettingsTests
            End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ChildWindowIsFirstShownAtItsSavedPlace()
+        Ui(Sub()
+               S.Reset()
+               S.Alarm_Left = 211
+               S.Alarm_Top = 133
+               S.Alarm_Visible = True
+               FrmAlarm = New Alarm()    ' never shown before, as at a start
+               LoadMain()
+               Assert.Equal(New Drawing.Point(211, 133), FrmAlarm.Location)
+               FrmAlarm.Hide()
+               S.Reset()
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ResetSettingTakesTheRunningProgramOutOfSuperUser()
+        Ui(Sub()
+               S.Reset()
+               S.SuperStart = True
+               S.SuperStart_Fixed = True
+               LoadMain()
+               FrmParent.MenuSetting_ResetSetting.PerformClick()
+               Assert.False(FlgSuperUser)
+               SaveSetting_App()
+               Assert.False(S.SuperStart)
+               S.Reset()
+           End Sub)
+    End Sub
+
     ' A minimized main window cannot be made here: Mono under Xvfb without a window manager
     ' never reports FormWindowState.Minimized for a shown form, so only the normal branch runs.
     <Theory>

@@ -43,7 +43,13 @@ Module grob_serial
     End Sub
 
     Friend Sub Send_Cmd(ByVal cmd As String)
-        Port.Write(cmd & vbCr)
+        If Port.IsOpen Then
+            Port.Write(cmd & vbCr)
+        Else
+            ' No port: the command is answered by ERR, taken at the next tick as any answer is.
+            RecvBuf &= "ERR" & vbCr
+            RecvTimer.Start()
+        End If
     End Sub
 
     ''' <summary>

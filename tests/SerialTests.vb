@@ -134,6 +134,15 @@ Public Class SerialTests
     End Sub
 
     <Fact>
+    Public Sub ReadWithNoPortOpenIsCancelledAndTheProgramStaysUp()
+        Ui(Sub()
+               Screens()
+               Port.Close()
+               Assert.True(ClosesItself(Sub() FrmUprm.BtnReadServo.PerformClick()))
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CancelStopsTheReadAndClosesTheProgressDialog()
         Ui(Sub()
                Connect()

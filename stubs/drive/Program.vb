@@ -79,10 +79,12 @@ Module Program
                 If f.Length <> 3 Then Return "ERR"
                 SerialDriver = f(1)
                 NameDriver = f(2)
+                SaveState()
                 Return "DRSERWR"
             Case "DRTYPWR"
                 If f.Length <> 2 OrElse Not TryHex(f(1), 1, v) Then Return "ERR"
                 CodeDriver = v
+                SaveState()
                 Return "DRTYPWR"
             Case "FLSCT"
                 If f.Length <> 2 OrElse Not TryHex(f(1), &HFFFF, v) Then Return "ERR"

@@ -874,6 +874,7 @@ Public Class Prm_User
                 ReturnCode = Windows.Forms.DialogResult.OK
             Catch ex As Exception
                 FileClose(2)
+                MessageBox.Show(ex.ToString, ex.Message)
                 ReturnCode = Windows.Forms.DialogResult.Cancel
             End Try
         Else
@@ -981,7 +982,9 @@ Public Class Prm_User
             End If
 
         Catch e1 As Exception
+            ' A file that cannot be read loads nothing, so the views keep what they held.
             MessageBox.Show(e1.ToString, e1.Message)
+            Return ReturnCode
         Finally
             FileClose(FileNumber)
         End Try
@@ -1043,7 +1046,8 @@ Public Class Prm_User
             FileGet(FileNumber, MyCmpPrm, 1)
             src = MyCmpPrm
         Catch e1 As Exception
-            MessageBox.Show(e1.ToString, e1.Message)
+            ' LoadPrmFile shows the error and loads nothing.
+            Throw
         Finally
             FileClose(FileNumber)
         End Try
@@ -1102,14 +1106,14 @@ Public Class Prm_User
         dest(2) = CInt(dest(2) / maxdev)
         dest(3) = CInt(dest(3) / maxdev)
         ' If the reduced dest(2) still does not fit 16 bits, both values are divided by the first
-        ' ap whose running quotient is 65535 or less, and the user is warned. For example, 100000
+        ' ap for which dest(2) / ap is 65535 or less, and the user is warned. For example, 100000
         ' stops at ap=2 and gives 50000. CInt rounding means the ratio is then only approximate.
         If dest(2) > 65535 Then
             Dim ap As Integer = 1
             Dim temp As Long = dest(2)
             Do Until temp <= 65535
                 ap = ap + 1
-                temp = temp / ap
+                temp = dest(2) / ap
             Loop
 
             dest(2) = CInt(dest(2) / ap)

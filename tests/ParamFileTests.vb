@@ -33,6 +33,43 @@ Public Class ParamFileTests
                Assert.Equal(&HABCD, CInt(FrmSprm.GridViewSystem.Rows(5).Cells(FrmSprm.ValueSystemPrm1.Index).Value))
                Assert.Equal(&H1234, CInt(FrmSprm.GridViewLinkUnit.Rows(3).Cells(FrmSprm.ValueLinkUnit1.Index).Value))
                Assert.True(FrmUprm.BtnWriteServo.Enabled)
+               FrmUprm.BtnWriteServo.Enabled = False
+               Using lock As New FileStream(p, FileMode.Open, FileAccess.Read, FileShare.None)
+                   Modals(Sub() Assert.False(FrmUprm.LoadPrmFile(p, 2)), Sub(f) f.Close())
+               End Using
+               Assert.Equal(&H80000001UI, ViewPrmUser(0, 0))
+               Assert.False(FrmUprm.BtnWriteServo.Enabled)
+               File.Delete(p)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheViewsAndAFailedWriteIsShown()
+        Ui(Sub()
+               Screens()
+               Dim p As String = Path.Combine(Path.GetTempPath(), "si3test-" & Guid.NewGuid().ToString("N") & ".s3pm")
+               ViewPrmUser(1, 2) = 77
+               ViewPrmSys(3) = 9
+               ' Clicked once the timer's tick is over, so that the dialogs it opens are seen too.
+               Dim saveAs As Action(Of Form) = Sub(f) f.BeginInvoke(New MethodInvoker(Sub() CType(f.AcceptButton, Button).PerformClick()))
+               Dim result As DialogResult
+               FrmUprm.SaveFileDialog1.FileName = p
+               Modals(Sub() result = FrmUprm.SavePrmFile(), saveAs)
+               Assert.Equal(DialogResult.OK, result)
+               Dim saved As Byte() = File.ReadAllBytes(p)
+               Assert.Equal(857 * 8, saved.Length)
+               Assert.Equal(77L, BitConverter.ToInt64(saved, 102 * 8))
+               Assert.Equal(9L, BitConverter.ToInt64(saved, 603 * 8))
+               ' The file is there, so the dialog asks to overwrite it, then the failed write is told.
+               Dim told As Boolean = False
+               Using lock As New FileStream(p, FileMode.Open, FileAccess.Read, FileShare.None)
+                   Modals(Sub() result = FrmUprm.SavePrmFile(), saveAs, saveAs, Sub(f)
+                                                                                told = True
+                                                                                f.Close()
+                                                                            End Sub)
+               End Using
+               Assert.Equal(DialogResult.Cancel, result)
+               Assert.True(told)
                File.Delete(p)
            End Sub)
     End Sub
@@ -115,6 +152,18 @@ Public Class ParamFileTests
                Assert.Equal(2000UI, ViewPrmUser(2, 3))
                Assert.Equal({1UI, 2UI, 3UI, 4UI}, {ViewPrmUser(0, 8), ViewPrmUser(0, 9), ViewPrmUser(0, 10), ViewPrmUser(0, 11)})
                Assert.Equal({1UI, 2UI, 3UI}, {ViewPrmUser(0, 13), ViewPrmUser(0, 14), ViewPrmUser(0, 15)})
+
+               ' With the drive's type known no driver dialog: 200000 : 7 is divided by 4 to fit 16 bits.
+               StsSerial.FlgINF = 1
+               Dim big As String = OldPrm(2, 7, 3, 20)
+               Modals(Sub() Assert.True(FrmUprm.LoadPrmFile(big, 2)), Sub(f) f.Close(), Sub(f) CType(f, MotorTypeSelect).BtnCancel.PerformClick())
+               Assert.Equal({50000UI, 2UI}, {ViewPrmUser(0, 2), ViewPrmUser(0, 3)})
+               Using lock As New FileStream(p, FileMode.Open, FileAccess.Read, FileShare.None)
+                   Modals(Sub() Assert.False(FrmUprm.LoadPrmFile(p, 2)), Sub(f) f.Close())
+               End Using
+               Assert.Equal(50000UI, ViewPrmUser(0, 2))
+               StsSerial = New DriverInfo
+               File.Delete(big)
                File.Delete(p)
            End Sub)
     End Sub

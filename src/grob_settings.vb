@@ -353,6 +353,7 @@ Module grob_settings
             My.Settings.Save()
 
         Catch ExpSave As Exception
+            MessageBox.Show(ExpSave.ToString, ExpSave.Message)
         End Try
 
     End Sub
@@ -887,11 +888,12 @@ Module grob_settings
                 If System.IO.File.Exists(fullpath) Then
                     System.IO.File.Delete(fullpath)
                     ' File.Delete can return while the entry still exists if another handle is
-                    ' open. If the file is still there, this blocks until the watcher reports the
-                    ' Deleted change, so the caller restarts only after the file is gone.
+                    ' open. If the file is still there, this waits for the watcher to report the
+                    ' Deleted change, at most one second, since the file can go before the wait
+                    ' starts.
                     Using FW As New System.IO.FileSystemWatcher(System.IO.Path.GetDirectoryName(fullpath), System.IO.Path.GetFileName(fullpath))
                         If System.IO.File.Exists(fullpath) Then
-                            FW.WaitForChanged(System.IO.WatcherChangeTypes.Deleted)
+                            FW.WaitForChanged(System.IO.WatcherChangeTypes.Deleted, 1000)
                         End If
                     End Using
                     Return True
@@ -908,14 +910,18 @@ Module grob_settings
         ' Converts a size stored in 96-DPI units to device pixels. For example, 900 at 144 DPI
         ' gives 900 * 144 / 96 = 1350. Positions are never passed through this or DefaultDpi, only
         ' widths and heights.
-        DpiScale = CInt(CDbl(src) * CDbl(FrmDevice.CreateGraphics().DpiX) / 96.0)
+        Using g As Graphics = FrmDevice.CreateGraphics()
+            DpiScale = CInt(CDbl(src) * CDbl(g.DpiX) / 96.0)
+        End Using
     End Function
 
     Public Function DefaultDpi(ByVal src As Integer) As Integer
         ' Inverse of DpiScale, so stored sizes stay in 96-DPI units across monitors. For example,
         ' 1350 at 144 DPI stores 1350 * 96 / 144 = 900. CInt rounds to the nearest integer with
         ' ties to even, so a load and save round trip can shift a size by one pixel.
-        DefaultDpi = CInt(src * 96.0 / FrmDevice.CreateGraphics().DpiX)
+        Using g As Graphics = FrmDevice.CreateGraphics()
+            DefaultDpi = CInt(src * 96.0 / g.DpiX)
+        End Using
     End Function
 
 End Module

@@ -168,33 +168,33 @@ Module grob_status
         Dim count As UInt16 = 0
         Select Case DataCategory
             Case DATA_MONSIN
-                count = 208
+                count = SIZE_PRM_MONSIN
             Case DATA_MON
-                count = 59
+                count = SIZE_PRM_MON
             Case DATA_HAKEI
-                count = 7
+                count = SIZE_PRM_HAKEI
             Case DATA_SIREIDEVICE
-                count = &H17
+                count = SIZE_PRM_SIREIDEVICE
             Case DATA_KIHON
-                count = &H18
+                count = SIZE_PRM_KIHON
             Case DATA_SERVO
-                count = &H20
+                count = SIZE_PRM_SERVO
             Case DATA_TRQ
-                count = &H18
+                count = SIZE_PRM_TRQ
             Case DATA_DECJOG
-                count = &H18
+                count = SIZE_PRM_DECJOG
             Case DATA_OTHER
-                count = &H30
+                count = SIZE_PRM_OTHER
             Case DATA_LINKUNIT
-                count = &H28
+                count = SIZE_PRM_LINKUNIT
             Case DATA_HOSEITBL
-                count = &H10A
+                count = SIZE_PRM_HOSEITBL
             Case DATA_POINTTBL
-                count = &HE
+                count = SIZE_PRM_POINTTBL
             Case DATA_MOTORPRM
-                count = &H80
+                count = SIZE_PRM_MTBL
             Case DATA_SYSTEM
-                count = &HE0
+                count = SIZE_PRM_SYSTEM
         End Select
         Return count
     End Function
@@ -207,35 +207,35 @@ Module grob_status
         Dim addr As UInt16 = 0
         Select Case DataCategory
             Case DATA_MONSIN
-                addr = 0
+                addr = STARTADD_MONSIN
             Case DATA_MON
-                addr = &H2000
+                addr = STARTADD_MON
             Case DATA_HAKEI
-                addr = &H2400
+                addr = STARTADD_HAKEI
             Case DATA_SIREIDEVICE
-                addr = &H3000
+                addr = STARTADD_SIREIDEVICE
             Case DATA_KIHON
-                addr = &H4000
+                addr = STARTADD_KIHON
             Case DATA_SERVO
-                addr = &H4040
+                addr = STARTADD_SERVO
             Case DATA_TRQ
-                addr = &H4100
+                addr = STARTADD_TRQ
             Case DATA_DECJOG
-                addr = &H4140
+                addr = STARTADD_DECJOG
             Case DATA_OTHER
-                addr = &H4800
+                addr = STARTADD_OTHER
             Case DATA_LINKUNIT
-                addr = &H41C0
+                addr = STARTADD_LINKUNIT
             Case DATA_HOSEI
-                addr = &H4200
+                addr = STARTADD_HOSEI
             Case DATA_HOSEITBL
-                addr = &H4300
+                addr = STARTADD_HOSEITBL
             Case DATA_POINTTBL
-                addr = &H5000
+                addr = STARTADD_POINTTBL
             Case DATA_MOTORPRM
-                addr = &H7000
+                addr = STARTADD_MOTORPRM
             Case DATA_SYSTEM
-                addr = &H7A00
+                addr = STARTADD_SYSTEM
         End Select
         Return addr
     End Function
@@ -244,7 +244,7 @@ Module grob_status
         Dim tsu As UInt16
         Dim gen As UInt16
         ' The four-digit decimal form splits into a group (first two digits) and an index (last
-        ' two). For example, 102 becomes "0102", so group 1 and index 2 give &H4040 + 4 = &H4044.
+        ' two). For example, 102 becomes "0102", so group 1 and index 2 give STARTADD_SERVO + 4 = &H4044.
         tsu = CUShort(Left(NumPrmDec.ToString("D4"), 2))
         gen = CUShort(Right(NumPrmDec.ToString("D4"), 2))
         Select Case tsu
@@ -253,17 +253,17 @@ Module grob_status
                 ' correction table take one.
                 ReturnStr = "4" & FormatHex(gen * 2, 3)
             Case 1 'servo
-                ReturnStr = "4" & FormatHex(&H4040 + gen * 2, 3)
+                ReturnStr = "4" & FormatHex(STARTADD_SERVO + gen * 2, 3)
             Case 2 'trqlmt
-                ReturnStr = "4" & FormatHex(&H4100 + gen * 2, 3)
+                ReturnStr = "4" & FormatHex(STARTADD_TRQ + gen * 2, 3)
             Case 3 'decjog
-                ReturnStr = "4" & FormatHex(&H4140 + gen * 2, 3)
+                ReturnStr = "4" & FormatHex(STARTADD_DECJOG + gen * 2, 3)
             Case 4 'other
-                ReturnStr = "4" & FormatHex(&H4800 + gen * 2, 3)
+                ReturnStr = "4" & FormatHex(STARTADD_OTHER + gen * 2, 3)
             Case 5 'linkunit
                 ReturnStr = "4" & FormatHex(STARTADD_LINKUNIT + gen, 3)
             Case 6
-                ReturnStr = "4" & FormatHex(&H4200 + gen * 2, 3)
+                ReturnStr = "4" & FormatHex(STARTADD_HOSEI + gen * 2, 3)
             Case 10 'hoseitbl
                 ReturnStr = "4" & FormatHex(STARTADD_HOSEITBL + gen, 3)
             ' Groups not listed here, such as 7 to 9, give "0000".
@@ -277,18 +277,18 @@ Module grob_status
         ' The text must be a hex number, or the conversion throws. Ranges are tested in order, so
         ' the first match wins.
         Dim AddressDec As UInt32 = CUInt("&H" & AddressHEX)
-        If AddressDec <= &H1FFF Then
+        If AddressDec <= ENDADD_MONSIN Then
             ReturnStr = GetStrID("NameData" & LANG_SEL & "00" + HexToFormatHex(AddressHEX, 2)) ' if mon+ sin
-        ElseIf STARTADD_HAKEI <= AddressDec And AddressDec <= &H2BFF Then
+        ElseIf STARTADD_HAKEI <= AddressDec And AddressDec <= ENDADD_HAKEI Then
             ' Wave names repeat every 8 registers. For example, &H240A gives offset 10 Mod 8 = 2.
             Dim addrmod8 As UInt32
             addrmod8 = AddressDec - STARTADD_HAKEI
             addrmod8 = addrmod8 Mod 8
             ReturnStr = GetStrID("NameData" & LANG_SEL & "240" & FormatHex(addrmod8, 1))    ' if hakei
-        ElseIf STARTADD_HOSEITBL <= AddressDec And AddressDec <= &H43FF Then
+        ElseIf STARTADD_HOSEITBL <= AddressDec And AddressDec <= ENDADD_HOSEITBL Then
             ' The table name is followed by the decimal offset, so &H4305 gets the suffix "5".
             ReturnStr = GetStrID("NameData" & LANG_SEL & "4300") & (AddressDec - STARTADD_HOSEITBL).ToString   ' if hoseitable
-        ElseIf STARTADD_POINTTBL <= AddressDec And AddressDec <= &H5FFF Then
+        ElseIf STARTADD_POINTTBL <= AddressDec And AddressDec <= ENDADD_POINTTBL Then
             ' This assumes a four-character hex string: characters 2 and 3 are the point number,
             ' read as hex. For example, "5123" gives POINT 18.
             Dim tblno As String = Mid(AddressHEX, 2, 2)
@@ -297,12 +297,12 @@ Module grob_status
             Else
                 ReturnStr = ""
             End If
-        ElseIf STARTADD_MOTORPRM <= AddressDec And AddressDec <= &H79FF Then
+        ElseIf STARTADD_MOTORPRM <= AddressDec And AddressDec <= ENDADD_MOTORPRM Then
             ' 20 motor tables of 128 registers fill &H7000 to &H79FF. Names repeat per table, so
             ' &H7085 gives offset 5.
             Dim addrmod128 As UInt32
             addrmod128 = AddressDec - STARTADD_MOTORPRM
-            addrmod128 = addrmod128 Mod 128
+            addrmod128 = addrmod128 Mod SIZE_PRM_MTBL
             If GetStrID("NameData" & LANG_SEL & "70" & FormatHex(addrmod128, 2)) <> "" Then
                 ReturnStr = GetStrID("NameData" & LANG_SEL & "70" & FormatHex(addrmod128, 2))
             Else

@@ -20,10 +20,8 @@ Public Class Prm_Motor
     ''' </summary>
     Friend Sub LoadMotorPrmFile(ByVal FullPath As String, ByVal FileNumber As Integer)
         Dim BufPrm(NUM_MTBLS * SIZE_PRM_MTBL - 1) As Short
-        Dim MyCmpPrm As Array = BufPrm
         FileOpen(FileNumber, FullPath, OpenMode.Binary, OpenAccess.Read)
-        FileGet(FileNumber, MyCmpPrm, 1)
-        BufPrm = MyCmpPrm
+        FileGet(FileNumber, BufPrm, 1)
         For t As Integer = 0 To NUM_MTBLS - 1
             For i As Integer = 0 To SIZE_PRM_MTBL - 1
                 ViewMotorPrm(t, i) = BufPrm(t * SIZE_PRM_MTBL + i) And &HFFFF

@@ -97,7 +97,7 @@ Public Class Prm_User
         FrmCommSts.ShowDialog()
     End Sub
     Friend Sub StartReadServo()
-        ReadCategory = 4
+        ReadCategory = DATA_KIHON
         NowRWaddress = 0
         PrmUserRR = RRRW_PrmUser.For_PrmUser
         Call RR_mk(PurposeCmd.For_Prmuser)
@@ -105,8 +105,8 @@ Public Class Prm_User
         ' Progress counts Roundup(count, 32) for each register category. The total also includes
         ' categories 9 and 14, which this form does not read but the FrmSprm read that follows
         ' does.
-        InitProgress(FrmCommSts.ProgressBar1, Roundup(GetCountReg(4), 32) + Roundup(GetCountReg(5), 32) + Roundup(GetCountReg(6), 32) _
-        + Roundup(GetCountReg(7), 32) + Roundup(GetCountReg(8), 32) + Roundup(GetCountReg(9), 32) + Roundup(GetCountReg(14), 32), 0, 1)
+        InitProgress(FrmCommSts.ProgressBar1, Roundup(GetCountReg(DATA_KIHON), 32) + Roundup(GetCountReg(DATA_SERVO), 32) + Roundup(GetCountReg(DATA_TRQ), 32) _
+        + Roundup(GetCountReg(DATA_DECJOG), 32) + Roundup(GetCountReg(DATA_OTHER), 32) + Roundup(GetCountReg(DATA_LINKUNIT), 32) + Roundup(GetCountReg(DATA_SYSTEM), 32), 0, 1)
     End Sub
 
 
@@ -153,7 +153,7 @@ Public Class Prm_User
         Dim i As Integer
         Dim NowRRsize As Integer
 
-        INDEX_PRMUSER = ReadCategory - 4
+        INDEX_PRMUSER = ReadCategory - DATA_KIHON
         ProgressNext(FrmCommSts.ProgressBar1)
 
         Try
@@ -175,7 +175,7 @@ Public Class Prm_User
                     ViewPrmUser(INDEX_PRMUSER, j) = BufReadPrmUser(j)
                 Next
                 RefreshPrmDisp(INDEX_PRMUSER)
-                If ReadCategory < 8 Then
+                If ReadCategory < DATA_OTHER Then
                     ReadCategory = ReadCategory + 1
                     NowRWaddress = 0
                     Call RR_mk(PurposeCmd.For_Prmuser)
@@ -209,16 +209,16 @@ Public Class Prm_User
     End Sub
 
     Friend Sub StartWriteServo()
-        WriteCategory = 4
+        WriteCategory = DATA_KIHON
         NowRWaddress = 0
         PrmUserRW = RRRW_PrmUser.For_PrmUser
         Call RW_mk(PurposeCmd.For_Prmuser)
         Dim MaxProgress As Integer
-        MaxProgress = Roundup(GetCountReg(4), 32) + Roundup(GetCountReg(5), 32) + Roundup(GetCountReg(6), 32) _
-            + Roundup(GetCountReg(7), 32) + Roundup(GetCountReg(8), 32) 'PARAMETER USER
+        MaxProgress = Roundup(GetCountReg(DATA_KIHON), 32) + Roundup(GetCountReg(DATA_SERVO), 32) + Roundup(GetCountReg(DATA_TRQ), 32) _
+            + Roundup(GetCountReg(DATA_DECJOG), 32) + Roundup(GetCountReg(DATA_OTHER), 32) 'PARAMETER USER
         ' The system and link-unit categories are counted only when FlgSuperUser is set.
         If FlgSuperUser Then
-            MaxProgress = MaxProgress + Roundup(GetCountReg(9), 32) + Roundup(GetCountReg(14), 32)  'LINK UNIT + PARAMETER SYSEM
+            MaxProgress = MaxProgress + Roundup(GetCountReg(DATA_LINKUNIT), 32) + Roundup(GetCountReg(DATA_SYSTEM), 32)  'LINK UNIT + PARAMETER SYSEM
         End If
         InitProgress(FrmCommSts.ProgressBar1, MaxProgress, 0, 1)
 
@@ -232,7 +232,7 @@ Public Class Prm_User
         Dim regNumStr As String = ""
         Dim Edt As Short
 
-        Edt = WriteCategory - 4
+        Edt = WriteCategory - DATA_KIHON
 
         ' One RW command carries at most 32 registers, which is 16 parameters. Its form is
         ' "RW;<start hex, 4 digits>;<count hex>;lo;hi;...", and NowRWaddress advances by 2 per
@@ -277,7 +277,7 @@ Public Class Prm_User
             If NowRWaddress < GetCountReg(WriteCategory) Then
                 Call RW_mk(PurposeCmd.For_Prmuser)
             Else
-                If WriteCategory < 8 Then
+                If WriteCategory < DATA_OTHER Then
                     WriteCategory = WriteCategory + 1
                     NowRWaddress = 0
                     PrmUserRW = RRRW_PrmUser.For_PrmUser
@@ -308,7 +308,7 @@ Public Class Prm_User
         Dim hh As Integer
 
 
-        For hh = 0 To GetCountPrm(IndexCategory + 4) - 1
+        For hh = 0 To GetCountPrm(IndexCategory + DATA_KIHON) - 1
             Dim StrView As String 'ViewData
             Dim Dtx As Long
 
@@ -369,7 +369,7 @@ Public Class Prm_User
         DataStr = "0"
 
         Select Case IndexCategory
-            Case 0 'INDEX_USER.KIHON
+            Case INDEX_USR.KIHON
                 Select Case IndexPrm
                     Case 4, 5
                         DataStr = ValINT32(DataHex)
@@ -379,24 +379,24 @@ Public Class Prm_User
                         DataStr = CType("&H" + DataHex, UInteger)
                 End Select
 
-            Case 1
+            Case INDEX_USR.SERVO
                 DataStr = CType("&H" + DataHex, UInteger)
 
-            Case 2
+            Case INDEX_USR.TRQ
                 Select Case IndexPrm
                     Case 15, 16, 17, 18, 19, 20
                         DataStr = ValINT32(DataHex)
                     Case Else
                         DataStr = CType("&H" + DataHex, UInteger)
                 End Select
-            Case 3
+            Case INDEX_USR.DECJOG
                 Select Case IndexPrm
                     Case 5, 8, 12, 13, 14, 15 '分数
                         DataStr = ValINT32(DataHex)
                     Case Else
                         DataStr = CType("&H" + DataHex, UInteger)
                 End Select
-            Case 4
+            Case INDEX_USR.OTHER
                 Select Case IndexPrm
                     Case 9, 15, 17, 18, 30, 31, 32, 33, 34, 35
                         DataStr = ValINT32(DataHex)
@@ -418,21 +418,21 @@ Public Class Prm_User
         ConvData = 0
 
         Select Case IndexCategory
-            Case ConvSi2.Non
+            Case INDEX_USR.KIHON
                 Select Case IndexPrm
                     Case 4, 5
                         ' Signed parameters go through Integer and then hex, so "-1" is stored as
-                        ' &HFFFFFFFF. ConvSi2 values double as category indices 0 to 4 here.
+                        ' &HFFFFFFFF.
                         ConvData = "&H" + Hex(CType(DataPrmStr, Integer))
                     Case 6, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18
                         ConvData = "&H" + DataPrmStr
                     Case Else
                         ConvData = DataPrmStr
                 End Select
-            Case ConvSi2.Asit
+            Case INDEX_USR.SERVO
                 ConvData = DataPrmStr
 
-            Case ConvSi2.Bit3
+            Case INDEX_USR.TRQ
                 Select Case IndexPrm '<-グループ1
                     Case 13, 14
                         ConvData = "&H" + DataPrmStr
@@ -441,14 +441,14 @@ Public Class Prm_User
                     Case Else
                         ConvData = DataPrmStr
                 End Select
-            Case ConvSi2.Bit4
+            Case INDEX_USR.DECJOG
                 Select Case IndexPrm '分数
                     Case 5, 8, 12, 13, 14, 15
                         ConvData = "&H" + Hex(CType(DataPrmStr, Integer))
                     Case Else
                         ConvData = DataPrmStr
                 End Select
-            Case ConvSi2.Trq
+            Case INDEX_USR.OTHER
                 Select Case IndexPrm
                     Case 9, 15, 17, 18, 30, 31, 32, 33, 34, 35
                         ConvData = "&H" + Hex(CType(DataPrmStr, Integer))
@@ -567,11 +567,11 @@ Public Class Prm_User
                     If Idx1 = -1 Then
                         Idx1 = 4
                     End If
-                    NextIdx = CShort(GetCountPrm(Idx1 + 4)) - 1
+                    NextIdx = CShort(GetCountPrm(Idx1 + DATA_KIHON)) - 1
                 End If
             Case Keys.Return, Keys.Down
                 NextIdx = Idx2 + 1
-                If Idx2 = CShort(GetCountPrm(Idx1 + 4)) - 1 Then
+                If Idx2 = CShort(GetCountPrm(Idx1 + DATA_KIHON)) - 1 Then
                     Idx1 = Idx1 + 1
                     If Idx1 = 5 Then
                         Idx1 = 0
@@ -746,7 +746,7 @@ Public Class Prm_User
                 If SaveFileDialog1.FilterIndex = 1 Then
                     'binaryで保存
                     'ーーーーーーーーーーーーーーーー
-                    Dim SavePrm(DEFAULT_HEIGHT + 100 + 256) As Long
+                    Dim SavePrm(500 + 100 + 256) As Long
                     'サーボパラメータ
                     Dim Rr, Cc As Integer
                     Rr = 0
@@ -763,7 +763,7 @@ Public Class Prm_User
                     'Linkユニットパラメータ
                     Cc = 0
                     Do
-                        SavePrm(DEFAULT_HEIGHT + Cc) = ViewLinkUnit(Cc)
+                        SavePrm(500 + Cc) = ViewLinkUnit(Cc)
                         Cc = Cc + 1
                     Loop Until Cc > 99
                     'SIシステムパラメータ
@@ -796,7 +796,7 @@ Public Class Prm_User
                     Dim NN As Integer
                     RR1 = 0
                     Do
-                        For CC1 = 0 To GetCountPrm(RR1 + 4) - 1
+                        For CC1 = 0 To GetCountPrm(RR1 + DATA_KIHON) - 1
                             KK = ViewPrmUser(RR1, CC1)
 
                             ' Sign-extends bit 31 so that a negative parameter is written as a
@@ -837,7 +837,7 @@ Public Class Prm_User
                     ' than ViewLinkUnit.
                     Do
                         savestr = "N"
-                        NN = DEFAULT_HEIGHT + NO1
+                        NN = 500 + NO1
                         savestr += NN.ToString("D4")
                         savestr += "," + CStr(FrmSprm.GridViewLinkUnit.Rows(NO1).Cells(FrmSprm.NameLinkUnit1.Index).Value)
                         savestr += "," + CStr(FrmSprm.GridViewLinkUnit.Rows(NO1).Cells(FrmSprm.ValueLinkUnit1.Index).Value)
@@ -914,11 +914,7 @@ Public Class Prm_User
         ' Same layout as SavePrm: 857 Longs, with categories at Rr*100+Cc (0 to 499), the link
         ' unit at 500 to 599 and system parameters at 600 to 855. FileGet fills exactly this many
         ' elements.
-        Dim BufPrm(DEFAULT_HEIGHT + 100 + 256) As Long
-
-        Dim MyCmpPrm As Array
-
-        MyCmpPrm = BufPrm
+        Dim BufPrm(500 + 100 + 256) As Long
 
         Try
             If Not System.IO.File.Exists(FullPath) Then
@@ -959,8 +955,7 @@ Public Class Prm_User
                 ' old counterpart keep their defaults.
                 FileOpen(FileNumber, My.Application.Info.DirectoryPath + extstr2, OpenMode.Binary, OpenAccess.Read)
 
-                FileGet(FileNumber, MyCmpPrm, 1)
-                BufPrm = MyCmpPrm
+                FileGet(FileNumber, BufPrm, 1)
                 ' FileNumber is still open on the default file at this point, so the conversion
                 ' needs a different file number.
                 ConvertSi2ParameterFile(BufPrm, FullPath, FileNumber + 1)
@@ -975,8 +970,7 @@ Public Class Prm_User
                 If FileLen(FullPath) = PROTTYPE_PRMFILE_LENGTH Then
                     ReadProtTypeParameterFile(BufPrm, FileNumber)
                 Else
-                    FileGet(FileNumber, MyCmpPrm, 1)
-                    BufPrm = MyCmpPrm
+                    FileGet(FileNumber, BufPrm, 1)
                 End If
 
             End If
@@ -1009,7 +1003,7 @@ Public Class Prm_User
             'Linkユニットパラメータ
             Cc = 0
             Do
-                ViewLinkUnit(Cc) = BufPrm(DEFAULT_HEIGHT + Cc)
+                ViewLinkUnit(Cc) = BufPrm(500 + Cc)
                 Cc = Cc + 1
             Loop Until Cc > 99
             'SIシステムパラメータ
@@ -1037,14 +1031,10 @@ Public Class Prm_User
     End Function
     Private Sub ConvertSi2ParameterFile(ByRef dest() As Long, ByVal FullPath As String, ByVal FileNumber As Integer)
         Dim src(109) As Integer
-        Dim MyCmpPrm As Array
-
-        MyCmpPrm = src
         Try
             FileOpen(FileNumber, FullPath, OpenMode.Binary, OpenAccess.Read)
 
-            FileGet(FileNumber, MyCmpPrm, 1)
-            src = MyCmpPrm
+            FileGet(FileNumber, src, 1)
         Catch e1 As Exception
             ' LoadPrmFile shows the error and loads nothing.
             Throw
@@ -1057,7 +1047,7 @@ Public Class Prm_User
         ' kind Non are skipped and their destination stays at the default-file value.
         For i As Integer = 0 To 79
             Dim j As Integer = Convert23_tbl(i, 1)
-            Dim a As Long = CType(src(i) And &HFFFFFFFFL, Long)
+            Dim a As Long = src(i) And &HFFFFFFFFL
             Select Case Convert23_tbl(i, 0)
                 Case ConvSi2.Asit
                     dest(j) = a
@@ -1174,11 +1164,8 @@ Public Class Prm_User
     Private Sub ReadProtTypeParameterFile(ByRef dest() As Long, ByVal FileNumber As Integer)
         ' Upper bound 384, which is 385 Longs, the same count used for PROTTYPE_PRMFILE_LENGTH.
         Dim src(PrmSizeTbl(0) + PrmSizeTbl(1) + PrmSizeTbl(2) + PrmSizeTbl(3) + PrmSizeTbl(4) + PrmSizeTbl(5) + PrmSizeTbl(6)) As Long
-        Dim MyCmpPrm As Array
 
-        MyCmpPrm = src
-        FileGet(FileNumber, MyCmpPrm, -1)
-        src = MyCmpPrm
+        FileGet(FileNumber, src, -1)
 
         Dim j As Integer = 0
         ' Block i of PrmSizeTbl goes to dest(i*100 ...). Blocks 0 to 4 are the five categories,

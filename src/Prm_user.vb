@@ -63,7 +63,7 @@ Public Class Prm_User
         ' Initialisation runs once. Resize does nothing until FlgInit is set, so the layout is
         ' applied by the explicit call below.
         If Not FlgInit Then
-            Call LoadSeeting_PrmUser()
+            Call LoadSetting_PrmUser()
             Call InitPrmMinMax()
             Call InitIOfuncTable()
             Call InitPrmLayOut()

@@ -164,7 +164,7 @@ Module grob_settings
     ''' "Si-Wave.exe"、Si-Wave.FrmUPrmセクションから設定値を読み込む
     ''' </summary>
     ''' <remarks></remarks>
-    Friend Sub LoadSeeting_PrmUser()
+    Friend Sub LoadSetting_PrmUser()
         Dim setting As My.MySettings = My.Settings
 
         FrmUprm.Left = setting.PrmUser_Left
@@ -708,8 +708,8 @@ Module grob_settings
         With FrmUprm
             .Left = 0
             .Top = 0
-            .Height = DpiScale(500)
-            .Width = DpiScale(780)
+            .Height = DpiScale(Prm_User.DEFAULT_HEIGHT)
+            .Width = DpiScale(Prm_User.DEFAULT_WIDTH)
             .Visible = False
         End With
 
@@ -825,8 +825,8 @@ Module grob_settings
 
         setting.PrmUser_Left = 0
         setting.PrmUser_Top = 0
-        setting.PrmUser_Height = DpiScale(500)
-        setting.PrmUser_Width = DpiScale(780)
+        setting.PrmUser_Height = DpiScale(Prm_User.DEFAULT_HEIGHT)
+        setting.PrmUser_Width = DpiScale(Prm_User.DEFAULT_WIDTH)
         setting.PrmUser_Visible = False
 
         setting.TblWrit_Left = 0
@@ -879,7 +879,7 @@ Module grob_settings
 
     Private Function FileDeleteWait(ByVal fullpath As String, ByVal retry As Integer) As Boolean
         ''<ADD 2021-05-30 START>---------------------------------------
-        If String.IsNullOrEmpty(fullpath) Or (String.IsNullOrEmpty(fullpath)) Then Return False
+        If String.IsNullOrEmpty(fullpath) Then Return False
         ' Each pass either deletes the file and returns True, or sleeps one second and tries
         ' again. Exceptions, such as a locked file, are dropped so the next pass can retry. If the
         ' file never exists, this returns False after retry passes, about retry seconds.
@@ -911,7 +911,7 @@ Module grob_settings
         ' gives 900 * 144 / 96 = 1350. Positions are never passed through this or DefaultDpi, only
         ' widths and heights.
         Using g As Graphics = FrmDevice.CreateGraphics()
-            DpiScale = CInt(CDbl(src) * CDbl(g.DpiX) / 96.0)
+            DpiScale = CInt(CDbl(src) * g.DpiX / 96.0)
         End Using
     End Function
 

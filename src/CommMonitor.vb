@@ -5,7 +5,7 @@ Public Class CommMonitor
     '文字列定数
     Friend StrCancel As String
     '
-    Private Sub WaitMonitor_TblWrit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CommMonitor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         BtnCancel.BackColor = System.Drawing.SystemColors.Control
         BtnCancel.Enabled = True
         lblProgress.Text = "" '進行中のコマ数は空(but,ゼロ クリア)

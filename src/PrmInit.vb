@@ -145,12 +145,7 @@ Module PrmInit
 
         For i As Integer = 0 To 4
 
-            ' Each branch selects PnlPrm(i).
-            If i = 0 Then oPnl = PnlPrm(0)
-            If i = 1 Then oPnl = PnlPrm(1)
-            If i = 2 Then oPnl = PnlPrm(2)
-            If i = 3 Then oPnl = PnlPrm(3)
-            If i = 4 Then oPnl = PnlPrm(4)
+            oPnl = PnlPrm(i)
             ' Category index i maps to the enum values that start at Categories.Function1, so the
             ' five tables follow that enum order.
             nRowCount = grob_status.GetCountPrm(i + Categories.Function1)
@@ -222,7 +217,7 @@ Module PrmInit
                     .Padding = New Padding(2, 2, 2, 2)
                     ' Column 0 holds the number. The name goes in column 1, the value box in
                     ' column 2 and the unit in column 3, as set by the INDEX_COLUMN constants.
-                    TableLayOutPrm(nCategory).Controls.Add(LblPrmNum(nCategory, cntPrm), 0, cntPrm)
+                    TableLayOutPrm(nCategory).Controls.Add(LblPrmNum(nCategory, cntPrm), INDEX_COLUMN_NUM, cntPrm)
                     .Anchor = (AnchorStyles.Right)
                     .Dock = DockStyle.Fill
                 End With
@@ -259,7 +254,7 @@ Module PrmInit
                     .Tag = "N" & nCategory.ToString("D2") & cntPrm.ToString("D2")
                     .Margin = New Padding(0)
                     .Padding = New Padding(2, 2, 2, 2)
-                    TableLayOutPrm(nCategory).Controls.Add(LblPrmName(nCategory, cntPrm), 1, cntPrm)
+                    TableLayOutPrm(nCategory).Controls.Add(LblPrmName(nCategory, cntPrm), INDEX_COLUMN_NAME, cntPrm)
                     .Anchor = (AnchorStyles.Right)
                     .Dock = DockStyle.Fill
                 End With
@@ -293,7 +288,7 @@ Module PrmInit
                     .Tag = "N" & nCategory.ToString("D2") & cntPrm.ToString("D2")
                     .Margin = New Padding(0)
                     .Padding = New Padding(2, 2, 2, 2)
-                    TableLayOutPrm(nCategory).Controls.Add(LblPrmUnit(nCategory, cntPrm), 3, cntPrm)
+                    TableLayOutPrm(nCategory).Controls.Add(LblPrmUnit(nCategory, cntPrm), INDEX_COLUMN_UNIT, cntPrm)
                     .Anchor = (AnchorStyles.Right)
                     .Dock = DockStyle.Fill
                 End With
@@ -330,7 +325,7 @@ Module PrmInit
                     .Padding = New Padding(2, 2, 2, 2)
                     .Multiline = False
                     .WordWrap = False
-                    TableLayOutPrm(nCategory).Controls.Add(TxtBoxPrm(nCategory, cntPrm), 2, cntPrm)
+                    TableLayOutPrm(nCategory).Controls.Add(TxtBoxPrm(nCategory, cntPrm), INDEX_COLUMN_TEXT, cntPrm)
                     .Anchor = (AnchorStyles.Right)
                     ' Value boxes whose unit text is "HEX" are tinted. The unit string is looked
                     ' up with the language offset.

@@ -8,7 +8,7 @@ Module grob_func
     End Enum
 
     ''' <summary>
-    ''' The last digits hex digits of value, zero padded. For example, "4" &amp; FormatHex(&amp;H4044, 3) is "4044".
+    ''' The last <paramref name="digits"/> hex digits of value, zero padded. For example, "4" &amp; FormatHex(&amp;H4044, 3) is "4044".
     ''' </summary>
     Friend Function FormatHex(ByVal value As Long, ByVal digits As Integer) As String
         Return Right(New String("0"c, digits) & Hex(value), digits)

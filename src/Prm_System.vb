@@ -1,7 +1,7 @@
 Public Class Prm_System
     ' The link-unit (9) and system (14) registers, one register a parameter, 32 a command.
-    Private ReadCategory As Short = -1
-    Private WriteCategory As Short = -1
+    Private ReadCategory As Short = DATA_NOTHING
+    Private WriteCategory As Short = DATA_NOTHING
     Private NowRWaddress As UInt16
 
     Public Sub New()
@@ -15,7 +15,7 @@ Public Class Prm_System
     ''' Reads the link-unit, then the system registers, after Prm_User's read.
     ''' </summary>
     Friend Sub ReadSv_Start()
-        WriteCategory = -1
+        WriteCategory = DATA_NOTHING
         ReadCategory = DATA_LINKUNIT
         NowRWaddress = 0
         Call RR_mk(PurposeCmd.For_PrmSystem)
@@ -25,15 +25,15 @@ Public Class Prm_System
     ''' Writes the link-unit, then the system registers, after Prm_User's write.
     ''' </summary>
     Friend Sub WriteSv_Start()
-        ReadCategory = -1
+        ReadCategory = DATA_NOTHING
         WriteCategory = DATA_LINKUNIT
         NowRWaddress = 0
         Call RW_mk(PurposeCmd.For_PrmSystem)
     End Sub
 
     Friend Sub CancelComm()
-        ReadCategory = -1
-        WriteCategory = -1
+        ReadCategory = DATA_NOTHING
+        WriteCategory = DATA_NOTHING
     End Sub
 
     Private Function ViewReg(ByVal category As Short, ByVal index As Integer) As UInt16
@@ -71,7 +71,7 @@ Public Class Prm_System
             NowRWaddress = 0
             Call RR_mk(PurposeCmd.For_PrmSystem)
         Else
-            ReadCategory = -1
+            ReadCategory = DATA_NOTHING
             Call UpdateGridViewSystem()
             PrmUserSys_Read_Already = True
             FrmUprm.BtnWriteServo.Enabled = True
@@ -89,7 +89,7 @@ Public Class Prm_System
             NowRWaddress = 0
             Call RW_mk(PurposeCmd.For_PrmSystem)
         Else
-            WriteCategory = -1
+            WriteCategory = DATA_NOTHING
             Send_Cmd("FLSCT;0")
             ProgClose_timer = 2
         End If

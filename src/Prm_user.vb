@@ -114,7 +114,7 @@ Public Class Prm_User
         RRRW_mk_PrmUser = ""
 
         ' A pending write takes priority over a read. When neither is pending the result is "".
-        If PrmUserRW = 0 Then
+        If PrmUserRW = RRRW_PrmUser.For_Nothing Then
             Select Case PrmUserRR
                 Case RRRW_PrmUser.For_PrmUser
                     RRRW_mk_PrmUser = RRComMake(GetStartReg(ReadCategory), GetCountReg(ReadCategory), NowRWaddress)
@@ -182,7 +182,7 @@ Public Class Prm_User
                 Else
                     PrmUserRR = RRRW_PrmUser.For_Nothing
                     PrmUserRW = RRRW_PrmUser.For_Nothing
-                    ReadCategory = -1
+                    ReadCategory = DATA_NOTHING
                     Call CommComm_Copy()
                     FrmSprm.ReadSv_Start()
                 End If
@@ -283,7 +283,7 @@ Public Class Prm_User
                     PrmUserRW = RRRW_PrmUser.For_PrmUser
                     Call RW_mk(PurposeCmd.For_Prmuser)
                 Else
-                    WriteCategory = -1
+                    WriteCategory = DATA_NOTHING
                     PrmUserRR = RRRW_PrmUser.For_Nothing
                     PrmUserRW = RRRW_PrmUser.For_Nothing
                     Call CommComm_Copy()
@@ -319,7 +319,7 @@ Public Class Prm_User
             PrmInit.TxtBoxPrm(IndexCategory, hh).Text = Dtx
 
             ' 機能選択の場合
-            If IndexCategory = 0 Then
+            If IndexCategory = INDEX_USR.KIHON Then
                 Select Case hh
                     Case 6, 17, 18
                         PrmInit.TxtBoxPrm(IndexCategory, hh).Text = Hex(CType(Dtx, UInteger))
@@ -340,7 +340,7 @@ Public Class Prm_User
             End If
 
             ' 入出力表示の場合
-            If IndexCategory = 2 Then
+            If IndexCategory = INDEX_USR.TRQ Then
                 Select Case hh
                     Case 13, 14
                         PrmInit.TxtBoxPrm(IndexCategory, hh).Text = Hex(CType(Dtx, UInteger))
@@ -348,7 +348,7 @@ Public Class Prm_User
                 Continue For
             End If
             ' 表示ロジック選択の場合
-            If IndexCategory = 4 Then
+            If IndexCategory = INDEX_USR.OTHER Then
                 Select Case hh
                     Case 13, 19
                         PrmInit.TxtBoxPrm(IndexCategory, hh).Text = Hex(CType(Dtx, UInteger))
@@ -1035,9 +1035,7 @@ Public Class Prm_User
             FileOpen(FileNumber, FullPath, OpenMode.Binary, OpenAccess.Read)
 
             FileGet(FileNumber, src, 1)
-        Catch e1 As Exception
-            ' LoadPrmFile shows the error and loads nothing.
-            Throw
+            ' A read error goes on to LoadPrmFile, which shows it and loads nothing.
         Finally
             FileClose(FileNumber)
         End Try

@@ -38,7 +38,7 @@ Public Class DrType
         Try
             ' Only indexes 0 and 1 exist. A larger CodeDriver throws here, and the exception is
             ' swallowed, so no button is preset. UShort rules out negative values.
-            RadioBtnList(CInt(drtype)).Checked = True
+            RadioBtnList(drtype).Checked = True
         Catch ex As Exception
             'スルー
         End Try
